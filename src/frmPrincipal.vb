@@ -1,0 +1,23 @@
+Public Class frmPrincipal
+
+    Private Sub btnEmpresa_Click(sender As System.Object, e As System.EventArgs) Handles btnAbreEmpresa.Click
+    End Sub
+
+    Private Sub frmPrincipal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        txtEmpresa.Text = "ct2017_COMERCIAL_EMPRESARIAL"
+    End Sub
+
+    Private Sub frmPrincipal_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    End Sub
+
+    Private Sub btnBuscaPoliza_Click(sender As Object, e As EventArgs) Handles btnBuscaPoliza.Click
+        ' Show is modeless and uses the VB default form instance, so the main window stays usable
+        ' and repeated clicks reuse one open instance.
+        Call frmBuscaPoliza.Show()
+    End Sub
+
+    Private Sub btnCreaPoliza_Click(sender As Object, e As EventArgs) Handles btnCreaPoliza.Click
+        Call frmCreaPoliza.Show()
+    End Sub
+
+End Class
