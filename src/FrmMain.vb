@@ -180,6 +180,7 @@ Public Class FrmMain
                         Genera_Poliza()
                     End If
                 Next
+                lResult = CierraEmpresa()
                 Application.DoEvents()
                 DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm(False)
                 If Errores > 0 Then
@@ -215,14 +216,48 @@ Public Class FrmMain
     Private Sub Conecta_CTW(Empresa As String)
         Try
             Conectado = False
+            lResult = AbreEmpresa(Empresa)
+            If lResult <> 0 Then Throw New Exception("Código " & lResult)
+            Conectado = True
         Catch ex As Exception
             ErrMsg("No se Pudo Conectar al Servicio de COMPAC Error:" & ex.Message, "Intente de Nuevo/Avise a Soporte")
             Guarda_Bitacora("No se Pudo Conectar a CTi***")
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Posts the focused row of GridView1 into the open company with the next folio of its tipo, and
+    ''' records the outcome in CTW.dbo.Polizas and the log: the suffix-2 columns for company 3, whose
+    ''' procedure (Consulta_Polizas_CEN2) reads them.
+    ''' </summary>
     Private Sub Genera_Poliza()
-
+        Dim Poliza_CTW As Integer = GridView1.GetFocusedRowCellValue("poliza")
+        Dim Folio As Integer = 0
+        Dim Estado As String = "Posteada"
+        Dim Mensaje As String
+        Try
+            If GridView1.GetFocusedRowCellValue("Poliza Descuadrada") = True And Not ChkDescuadradas.Checked Then
+                Throw New Exception("Poliza Descuadrada")
+            End If
+            Dim PolizaCTi As New PolizaContable With {.Tipo = GridView1.GetFocusedRowCellValue("tipo"), .Fecha = GridView1.GetFocusedRowCellValue("fecha"), .Concepto = GridView1.GetFocusedRowCellValue("concepto")}
+            PolizaCTi.Folio = Proximo_Folio(PolizaCTi.Tipo)
+            For Each dr As DataRow In dtDetalles.Select("poliza = " & Poliza_CTW)
+                PolizaCTi.Movimientos.Add(New MovimientoPoliza With {.Cuenta = dr("cuenta"), .Concepto = dr("concepto"), .Cargo = dr("Cargos"), .Abono = dr("Abonos")})
+            Next
+            lResult = CreaPoliza(PolizaCTi)
+            If lResult <> 0 Then Throw New Exception("Código " & lResult)
+            Folio = PolizaCTi.Folio
+            Mensaje = "Poliza Contable Generada en CTi Folio:" & Folio
+        Catch ex As Exception
+            Errores += 1
+            Estado = "Error"
+            Mensaje = "No se Pudo Generar Poliza Contable Error:" & ex.Message
+        End Try
+        If IDEmpresa = 3 Then
+            Actualiza_Poliza2(Poliza_CTW, Folio, Estado, Mensaje)
+        Else
+            Actualiza_Poliza(Poliza_CTW, Folio, Estado, Mensaje)
+        End If
     End Sub
 
     Public Function Proximo_Folio(Tipo As Integer)
@@ -359,8 +394,9 @@ Public Class FrmMain
 
     Private Sub FrmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         If XtraMessageBox.Show("Desea Salir de la Aplicación?", "Salir Aplicación", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
-            Dbclose()
             e.Cancel = True
+        Else
+            Dbclose()
         End If
     End Sub
 

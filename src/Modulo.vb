@@ -16,6 +16,7 @@ Module Modulo
     Public GblNombre_Equipo As String
     Public GblMAC As String
     Public QryStr As String
+    Public CalcMae As Object
     ''' <summary>
     ''' Opens both connections and binds the shared commands to them. Conectado becomes True only
     ''' after both opens succeed; any failure leaves it False without rethrowing to the caller.

@@ -1,6 +1,12 @@
 Public Class frmPrincipal
 
     Private Sub btnEmpresa_Click(sender As System.Object, e As System.EventArgs) Handles btnAbreEmpresa.Click
+        lResult = AbreEmpresa(txtEmpresa.Text)
+        If lResult <> 0 Then
+            ErrMsg("No se pudo abrir la empresa " & txtEmpresa.Text & ", código: " & lResult, "Abrir Empresa")
+        Else
+            Msg("Empresa " & txtEmpresa.Text & " abierta", "Abrir Empresa")
+        End If
     End Sub
 
     Private Sub frmPrincipal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -8,6 +14,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub frmPrincipal_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        lResult = CierraEmpresa()
     End Sub
 
     Private Sub btnBuscaPoliza_Click(sender As Object, e As EventArgs) Handles btnBuscaPoliza.Click
