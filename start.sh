@@ -8,7 +8,7 @@
 set -e
 cd "$(dirname "$0")"
 root=$(pwd)
-export MONO_IOMAP=all CTW_DATOS="${CTW_DATOS:-$root/.datos}"
+export LANG=es_MX.UTF-8 MONO_IOMAP=all CTW_DATOS="${CTW_DATOS:-$root/.datos}"
 mkdir -p "$CTW_DATOS"
 for host in erp.example conta.example; do
   grep -Eq "^[^#]*[[:space:]]$host([[:space:]]|\$)" /etc/hosts || echo "127.0.0.1 $host" >> /etc/hosts
@@ -20,19 +20,15 @@ if [ "$1" = test ]; then dotnet build -nologo -v q tests/CTWSyncDim.Tests.vbproj
 pkill -f 'SqlServer/bin/.*/SqlServer.exe' 2>/dev/null || true
 mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$root" ct2017_COMERCIAL_EMPRESARIAL ct_PRESTAMOS_PELRATRA ctCEN_21 > "$CTW_DATOS/SqlServer.log" 2>&1 &
 sqlserver=$!
-trap 'kill $sqlserver ${xvfb:-} 2>/dev/null' EXIT
+trap 'kill $sqlserver 2>/dev/null' EXIT
 for i in $(seq 60); do grep -q listo "$CTW_DATOS/SqlServer.log" && break; sleep 0.5; done
 grep -q listo "$CTW_DATOS/SqlServer.log" || { cat "$CTW_DATOS/SqlServer.log"; exit 1; }
 
-if [ -z "$DISPLAY" ]; then
-  Xvfb :77 -screen 0 1280x1024x24 >/dev/null 2>&1 & xvfb=$!
-  export DISPLAY=:77
-  sleep 1
-fi
-
+# Without a display, the program runs on a virtual one (Xvfb).
+run() { if [ -z "$DISPLAY" ]; then xvfb-run -a -s "-screen 0 1280x1024x24" "$@"; else "$@"; fi; }
 if [ "$1" = test ]; then
   runner=$(find "$(dotnet nuget locals global-packages -l | sed 's/^[^:]*: //')"xunit.runner.console -path '*net48*' -name xunit.console.exe | head -1)
-  mono "$runner" tests/bin/Debug/net48/CTWSyncDim.Tests.dll -parallel none -noappdomain
+  run mono "$runner" tests/bin/Debug/net48/CTWSyncDim.Tests.dll -parallel none -noappdomain
 else
-  mono src/bin/Debug/net48/CTWSyncDim.exe "$@"
+  run mono src/bin/Debug/net48/CTWSyncDim.exe "$@"
 fi

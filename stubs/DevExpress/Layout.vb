@@ -134,9 +134,12 @@ Namespace DevExpress.XtraLayout
                 o.Top < Control.Bottom AndAlso o.Bottom > Control.Top).Select(Function(o) o.Right + 2).DefaultIfEmpty(0).Max()
             Dim w = Math.Min(measured.Width + 2, Math.Max(right - limit, TextSize.Width))
             Dim size = host.Font.Size
-            While size > 6.0F AndAlso TextRenderer.MeasureText(Text, New Font(host.Font.FontFamily, size, host.Font.Style), Drawing.Size.Empty, TextFormatFlags.NoPadding).Width > w
+            Do While size > 6.0F
+                Using f As New Font(host.Font.FontFamily, size, host.Font.Style)
+                    If TextRenderer.MeasureText(Text, f, Drawing.Size.Empty, TextFormatFlags.NoPadding).Width <= w Then Exit Do
+                End Using
                 size -= 0.25F
-            End While
+            Loop
             If size < host.Font.Size Then lbl.Font = New Font(host.Font.FontFamily, size, host.Font.Style)
             lbl.Bounds = New Rectangle(right - w, Control.Top + (Control.Height - h) \ 2, w, h)
             lbl.TextAlign = ContentAlignment.MiddleLeft
