@@ -133,6 +133,7 @@ Public Class PruebasFrmMain
         Ventana.Close()
         Assert.Contains("Desea Salir", Mensajes.Single())
         Assert.False(Ventana.IsDisposed)
+        Assert.Equal(ConnectionState.Open, CnnSQL.State)
         Consulta(1)
         Assert.True(Ventana.GridView1.RowCount > 0)
         Cierra(Ventana)
