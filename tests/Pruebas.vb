@@ -50,6 +50,16 @@ Module Pruebas
         Espera()
     End Sub
 
+    ''' <summary>A query of the tests' own on the program's connection, with parameters @p0, @p1...</summary>
+    Function Consulta_SQL(Texto As String, ParamArray Valores() As Object) As Object
+        Using Cmd As New SqlClient.SqlCommand(Texto, CnnSQL)
+            For i As Integer = 0 To Valores.Length - 1
+                Cmd.Parameters.AddWithValue("@p" & i, Valores(i))
+            Next
+            Return Cmd.ExecuteScalar()
+        End Using
+    End Function
+
     Function Formas() As Global.CTWSyncDim.My.MyProject.MyForms
         Return Global.CTWSyncDim.My.MyProject.Forms
     End Function

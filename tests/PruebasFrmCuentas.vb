@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports DevExpress.XtraGrid
 
 ''' <summary>FrmCuentas as the Cuentas Contables button opens it, against the SQL Server stand-in.</summary>
@@ -51,10 +50,7 @@ Public Class PruebasFrmCuentas
     End Sub
 
     Private Function Cuenta(Folio As Object) As Object
-        Using Cmd As New SqlCommand("SELECT Numero_cuenta FROM CTW.dbo.cuentas_Ctw WHERE Folio = @nFolio", CnnSQL)
-            Cmd.Parameters.AddWithValue("@nFolio", Folio)
-            Return Cmd.ExecuteScalar()
-        End Using
+        Return Consulta_SQL("SELECT Numero_cuenta FROM CTW.dbo.cuentas_Ctw WHERE Folio = @p0", Folio)
     End Function
 
     <Fact>

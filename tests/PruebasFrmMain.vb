@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-
 ''' <summary>FrmMain as the program starts it, against the SQL Server and ledger stand-ins.</summary>
 Public Class PruebasFrmMain
     Implements IDisposable
@@ -27,15 +25,6 @@ Public Class PruebasFrmMain
     ''' <summary>The pólizas that Contabilizar takes: Posteable, with no ledger folio yet.</summary>
     Private Function Pendientes() As List(Of Integer)
         Return Enumerable.Range(0, Ventana.GridView1.RowCount).Where(Function(i) Valor(i, "Posteable") AndAlso (IsDBNull(Valor(i, "Consecutivo")) OrElse Valor(i, "Consecutivo") = 0)).Select(Function(i) CInt(Valor(i, "poliza"))).ToList()
-    End Function
-
-    Private Function Consulta_SQL(Texto As String, ParamArray Valores() As Object) As Object
-        Using Cmd As New SqlCommand(Texto, CnnSQL)
-            For i As Integer = 0 To Valores.Length - 1
-                Cmd.Parameters.AddWithValue("@p" & i, Valores(i))
-            Next
-            Return Cmd.ExecuteScalar()
-        End Using
     End Function
 
     Private Sub Contabiliza()
