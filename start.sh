@@ -17,7 +17,6 @@ done
 dotnet build -nologo -v q stubs/SqlServer/SqlServer.vbproj
 if [ "$1" = test ]; then dotnet build -nologo -v q tests/CTWSyncDim.Tests.vbproj; else dotnet build -nologo -v q src/CTWSyncDim.vbproj; fi
 
-pkill -f 'SqlServer/bin/.*/SqlServer.exe' 2>/dev/null || true
 mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$root" ct2017_COMERCIAL_EMPRESARIAL ct_PRESTAMOS_PELRATRA ctCEN_21 > "$CTW_DATOS/SqlServer.log" 2>&1 &
 sqlserver=$!
 trap 'kill $sqlserver 2>/dev/null' EXIT

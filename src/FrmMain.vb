@@ -247,6 +247,7 @@ Public Class FrmMain
             lResult = CreaPoliza(PolizaCTi)
             If lResult <> 0 Then Throw New Exception("Código " & lResult)
             Folio = PolizaCTi.Folio
+            GridView1.SetRowCellValue(GridView1.FocusedRowHandle, "Consecutivo", Folio)
             Mensaje = "Poliza Contable Generada en CTi Folio:" & Folio
         Catch ex As Exception
             Errores += 1

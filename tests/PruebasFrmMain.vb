@@ -147,6 +147,9 @@ Public Class PruebasFrmMain
         Assert.NotEmpty(Folios)
         Contabiliza()
         Assert.Contains(If(Descuadradas > 0, "con " & Descuadradas & " Errores", "Correctamente"), Mensajes.Last())
+        Dim Total As Long = Consulta_SQL("SELECT COUNT(*) FROM ctCEN_21.dbo.Polizas")
+        Contabiliza()
+        Assert.Equal(Total, Consulta_SQL("SELECT COUNT(*) FROM ctCEN_21.dbo.Polizas"))
         Consulta(3)
         For Each p As Integer In Folios.Keys
             Assert.Equal(Folios(p), Valor(Fila(p), "Consecutivo"))
@@ -155,9 +158,6 @@ Public Class PruebasFrmMain
         Next
         Dim Bitacora As String = IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "CTi"), "BitacoraCTi*.txt").OrderBy(Function(a) IO.File.GetLastWriteTime(a)).Last()
         Assert.Contains("Poliza:" & Folios.Keys.First(), IO.File.ReadAllText(Bitacora))
-        Dim Total As Long = Consulta_SQL("SELECT COUNT(*) FROM ctCEN_21.dbo.Polizas")
-        Contabiliza()
-        Assert.Equal(Total, Consulta_SQL("SELECT COUNT(*) FROM ctCEN_21.dbo.Polizas"))
     End Sub
 
     <Fact>
