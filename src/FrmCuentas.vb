@@ -434,6 +434,7 @@ Public Class FrmCuentas
                 WriteToEventLog(Me.Name & ":" & ex.Message, "ReplicaCTi Exception", EventLogEntryType.Error, "ReplicaCTi")
                 SplashScreenManager.CloseForm(False)
                 ErrMsg("Existe el Siguiente Error:" & vbNewLine & ex.Message, "Error de la Aplicación")
+                DbCommando.Parameters.Clear()
                 Exit Sub
             End Try
     End Sub
@@ -459,6 +460,7 @@ Public Class FrmCuentas
             WriteToEventLog(Me.Name & ":" & ex.Message, "ReplicaCTi Exception", EventLogEntryType.Error, "ReplicaCTi")
             SplashScreenManager.CloseForm(False)
             ErrMsg("Existe el Siguiente Error:" & vbNewLine & ex.Message, "Error de la Aplicación")
+            DbCommando.Parameters.Clear()
             Exit Sub
         End Try
     End Sub

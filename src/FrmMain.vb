@@ -115,11 +115,12 @@ Public Class FrmMain
     Private Sub GridView1_FocusedRowChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView1.FocusedRowChanged
         Try
             Renglon = GridView1.FocusedRowHandle
-            ' A DBNull poliza fails the conversion to Integer, the detail grid keeps its previous
-            ' contents, and the error is discarded.
+            ' A DBNull poliza fails the conversion to Integer, and the detail grid is emptied so
+            ' it shows no other entry's lines.
             Poliza = GridView1.GetFocusedRowCellValue("poliza")
             Trae_Detalles_Poliza()
         Catch ex As Exception
+            iDetalles.DataSource = Nothing
         Finally
         End Try
     End Sub
@@ -241,6 +242,7 @@ Public Class FrmMain
             End If
             Dim PolizaCTi As New PolizaContable With {.Tipo = GridView1.GetFocusedRowCellValue("tipo"), .Fecha = GridView1.GetFocusedRowCellValue("fecha"), .Concepto = GridView1.GetFocusedRowCellValue("concepto")}
             PolizaCTi.Folio = Proximo_Folio(PolizaCTi.Tipo)
+            If PolizaCTi.Folio = 0 Then Throw New Exception("Ocurrio error al Buscar el Folio")
             For Each dr As DataRow In dtDetalles.Select("poliza = " & Poliza_CTW)
                 PolizaCTi.Movimientos.Add(New MovimientoPoliza With {.Cuenta = dr("cuenta"), .Concepto = dr("concepto"), .Cargo = dr("Cargos"), .Abono = dr("Abonos")})
             Next
@@ -281,7 +283,7 @@ Public Class FrmMain
                 .Parameters.Add("@nFolio", SqlDbType.Int).Direction = ParameterDirection.Output
             End With
             DbCommandoLocal.ExecuteScalar()
-            If IsDBNull(DbCommandoLocal.Parameters("@nFolio").Value) Or DbCommandoLocal.Parameters("@nFolio").Value < 0 Then
+            If IsDBNull(DbCommandoLocal.Parameters("@nFolio").Value) OrElse DbCommandoLocal.Parameters("@nFolio").Value < 0 Then
                 ErrMsg("Ocurrio error al Buscar el Folio, Intente de Nuevo", "Error al Buscar ID")
             Else
                 ' The procedure returns the last folio used, so one is added to it. For example,
@@ -301,9 +303,9 @@ Public Class FrmMain
                 Dbclose()
                 DBInit()
             End If
-            ' Any exception returns 1, not 0, so callers cannot tell a failure from a real first
-            ' folio by the value alone.
-            Return 1
+            ' Any exception returns 0, as a null or negative output does, so callers can tell a
+            ' failure from a real folio.
+            Return 0
         End Try
     End Function
 

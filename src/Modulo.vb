@@ -35,7 +35,7 @@ Module Modulo
 
             Conectado = True
         Catch ex As Exception
-
+            Call WriteToEventLog(ex.Message, "ReplicaCTi Exception", EventLogEntryType.Error, "ReplicaCTi")
 
             Try
 
@@ -63,6 +63,7 @@ Module Modulo
                 .WindowStyle = ProcessWindowStyle.Normal
             End With
             proc.Start()
+            proc.Dispose()
 
         Catch ex As Exception
             Call WriteToEventLog(ex.Message, "ReplicaCTi Exception", EventLogEntryType.Error, "ReplicaCTi")
@@ -129,6 +130,7 @@ Module Modulo
         With CurrentVersion
             .OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             .SetValue(ApplicationName, ApplicationPath)
+            .Close()
         End With
 
     End Sub
@@ -148,6 +150,8 @@ Module Modulo
             Return True
         Catch Ex As Exception
             Return False
+        Finally
+            objEventLog.Dispose()
         End Try
     End Function
     Public Sub ErrMsg(ByVal Texto As String, ByVal Title As String)
@@ -163,10 +167,12 @@ Module Modulo
         ' DriveLetter is passed without the colon, which is appended here.
         objProcess.StartInfo.Arguments = " use " & DriveLetter & ": " & UNCPath & " " & strPassword & " /USER:" & strUsername
 
+        objProcess.StartInfo.UseShellExecute = False
         objProcess.StartInfo.CreateNoWindow = True
         objProcess.Start()
         ' Blocks the calling thread until net.exe exits.
         objProcess.WaitForExit()
+        objProcess.Dispose()
 
     End Sub
 
@@ -177,10 +183,12 @@ Module Modulo
 
         objProcess.StartInfo.FileName = "C:\removedrive\Win32\RemoveDrive.exe"
         objProcess.StartInfo.Arguments = Unidad
+        objProcess.StartInfo.UseShellExecute = False
         objProcess.StartInfo.CreateNoWindow = True
         objProcess.Start()
         ' Blocks the calling thread until RemoveDrive.exe exits.
         objProcess.WaitForExit()
+        objProcess.Dispose()
 
     End Sub
 End Module

@@ -161,6 +161,18 @@ Public Class PruebasFrmMain
     End Sub
 
     <Fact>
+    Public Sub Sin_Proximo_Folio_No_Postea_Y_Cuenta_Como_Error()
+        Consulta(3)
+        Dim Poliza As Integer = Pendientes().First(Function(p) Not Valor(Fila(p), "Poliza Descuadrada"))
+        Dim Total As Long = Consulta_SQL("SELECT COUNT(*) FROM ctCEN_21.dbo.Polizas")
+        CnnSQLLocal.Close()
+        Contabiliza()
+        Assert.Contains("Errores", Mensajes.Last())
+        Assert.Equal(Total, Consulta_SQL("SELECT COUNT(*) FROM ctCEN_21.dbo.Polizas"))
+        Assert.Contains("Buscar el Folio", Consulta_SQL("SELECT Mensaje_Posteo2 FROM CTW.dbo.Polizas WHERE Poliza = @p0", Poliza))
+    End Sub
+
+    <Fact>
     Public Sub Una_Descuadrada_Solo_Se_Postea_Con_La_Casilla()
         Consulta(2)
         Dim Poliza As Integer = Pendientes().First(Function(p) Valor(Fila(p), "Poliza Descuadrada"))
