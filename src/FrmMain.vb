@@ -273,8 +273,7 @@ Public Class FrmMain
                 .CommandType = CommandType.StoredProcedure
                 ' The database name comes from the EmpresaCTi column of the selected company, so
                 ' the company choice decides which ledger database is asked.
-                Dim Sp As String = Empresa_CTi & ".dbo.[Consulta_Proxima_Poliza]"
-                .CommandText = Sp
+                .CommandText = Empresa_CTi & ".dbo.[Consulta_Proxima_Poliza]"
                 ' Ejercicio and periodo come from the year and month of the focused row's fecha.
                 ' For example, a fecha in March gives @nPeriodo 3.
                 .Parameters.Add("@nEjercicio", SqlDbType.Int).Value = DatePart(DateInterval.Year, GridView1.GetFocusedRowCellValue("fecha"))
