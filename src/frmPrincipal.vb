@@ -1,6 +1,6 @@
 Public Class frmPrincipal
 
-    Private Sub btnEmpresa_Click(sender As System.Object, e As System.EventArgs) Handles btnAbreEmpresa.Click
+    Private Sub btnAbreEmpresa_Click(sender As System.Object, e As System.EventArgs) Handles btnAbreEmpresa.Click
         lResult = AbreEmpresa(txtEmpresa.Text)
         If lResult <> 0 Then
             ErrMsg("No se pudo abrir la empresa " & txtEmpresa.Text & ", código: " & lResult, "Abrir Empresa")
